@@ -91,7 +91,7 @@ Public Class CommandTests
                    empty.SourceWells.Clear()
                    Ui.Click(Ui.Well(form.SourcePlate, "C1"))
                    form.UpdateToolStripButton.PerformClick()
-                   Assert.False(form.SourcePlate.Wells.Concat(form.DestinationPlate.Wells).Any(Function(w) w.Selected))
+                   Assert.Empty(Ui.Selected(form.SourcePlate, form.DestinationPlate))
                    Assert.Equal({"Mix"}, form.CommandBox.Items.Cast(Of String))
                    Assert.Null(Ui.Well(form.DestinationPlate, "A1").Group)
                End Sub)
@@ -129,7 +129,7 @@ Public Class CommandTests
                    Ui.MakeCommand(form, "Third", 2, {"A3"}, {"A3"})
                    form.CommandBox.SelectedItem = "Mix"
                    Ui.Raise(form.CommandBox, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
-                   Assert.Equal({"A1", "B1", "C3"}, form.SourcePlate.Wells.Concat(form.DestinationPlate.Wells).Where(Function(w) w.Selected).Select(Function(w) w.AlphaNumericPostion))
+                   Assert.Equal({"A1", "B1", "C3"}, Ui.Selected(form.SourcePlate, form.DestinationPlate))
                    Ui.AnswerColor(Color.FromArgb(255, 10, 20, 30))
                    form.GroupColorToolStripButton.PerformClick()
                    Assert.Equal(Color.FromArgb(255, 10, 20, 30), mix.GroupColor)

@@ -56,6 +56,11 @@ Module Ui
         Return plate.Wells.First(Function(w) w.AlphaNumericPostion = name)
     End Function
 
+    ''' <summary>The names of the selected wells, plate by plate.</summary>
+    Function Selected(ByVal ParamArray plates() As Plate) As String()
+        Return plates.SelectMany(Function(p) p.Wells).Where(Function(w) w.Selected).Select(Function(w) w.AlphaNumericPostion).ToArray()
+    End Function
+
     ''' <summary>Answers the next open form that fits.</summary>
     Sub Answer(ByVal fits As Func(Of Form, Boolean), ByVal act As Action(Of Form))
         Dim timer As New System.Windows.Forms.Timer With {.Interval = 100}

@@ -1,23 +1,19 @@
 Imports TecanController
 
 Public Class WellTests
-    Private Shared Function Selected(ByVal plate As Plate) As String()
-        Return plate.Wells.Where(Function(w) w.Selected).Select(Function(w) w.AlphaNumericPostion).ToArray()
-    End Function
-
     <Fact>
     Sub DragSelectsTheFrameAndCtrlAddsASecondFrame()
         Ui.Run(Sub()
                    Dim form As Master = Ui.ShowPlates()
                    Dim plate As Plate = form.SourcePlate
                    Ui.Drag(Ui.Well(plate, "C2"), Ui.Well(plate, "A1"))
-                   Assert.Equal({"A1", "B1", "C1", "A2", "B2", "C2"}, Selected(plate))
+                   Assert.Equal({"A1", "B1", "C1", "A2", "B2", "C2"}, Ui.Selected(plate))
                    Ui.Key(Ui.Well(plate, "A1"), "OnKeyDown", Keys.ControlKey Or Keys.Control)
                    Ui.Drag(Ui.Well(plate, "E5"), Ui.Well(plate, "E6"))
                    Ui.Key(Ui.Well(plate, "A1"), "OnKeyUp", Keys.ControlKey)
-                   Assert.Equal({"A1", "B1", "C1", "A2", "B2", "C2", "E5", "E6"}, Selected(plate))
+                   Assert.Equal({"A1", "B1", "C1", "A2", "B2", "C2", "E5", "E6"}, Ui.Selected(plate))
                    Ui.Drag(Ui.Well(plate, "H12"), Ui.Well(plate, "H12"))
-                   Assert.Equal({"H12"}, Selected(plate))
+                   Assert.Equal({"H12"}, Ui.Selected(plate))
                End Sub)
     End Sub
 
@@ -30,10 +26,10 @@ Public Class WellTests
                    Ui.Key(Ui.Well(form.SourcePlate, "A1"), "OnKeyDown", Keys.ShiftKey Or Keys.Shift)
                    Ui.Click(Ui.Well(form.SourcePlate, "A1"))
                    Ui.Key(Ui.Well(form.SourcePlate, "A1"), "OnKeyUp", Keys.ShiftKey)
-                   Assert.Equal({"A1", "B1"}, Selected(form.SourcePlate))
-                   Assert.Equal({"C3"}, Selected(form.DestinationPlate))
+                   Assert.Equal({"A1", "B1"}, Ui.Selected(form.SourcePlate))
+                   Assert.Equal({"C3"}, Ui.Selected(form.DestinationPlate))
                    Ui.Raise(form.SourcePlate, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 630, 430, 0))
-                   Assert.Empty(Selected(form.SourcePlate))
+                   Assert.Empty(Ui.Selected(form.SourcePlate))
                End Sub)
     End Sub
 
