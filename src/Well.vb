@@ -524,6 +524,7 @@ Public Class Well
 
         ' An unknown name adds nothing, but the refresh calls below still run.
         If Not (IsNothing(CurrentGroup)) Then
+            If Not (IsNothing(MyGroup)) Then MyGroup.DestinationWells.Remove(CType(Me, Well))
             CurrentGroup.DestinationWells.Add(CType(Me, Well))
             MyGroup = CurrentGroup
             Me.Invalidate()

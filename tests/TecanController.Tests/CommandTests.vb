@@ -66,6 +66,17 @@ Public Class CommandTests
                    Assert.Single(seen)
                    Assert.Same(mix, Ui.Well(form.DestinationPlate, "E5").Group)
                    Assert.Equal(6, Ui.Rows(form).Count)
+                   ' Onto a well already in the command: no row is added twice.
+                   Ui.SelectWells(Ui.Well(form.SourcePlate, "A1"), Ui.Well(form.SourcePlate, "B1"))
+                   Ui.Well(form.DestinationPlate, "D4").TransferHereToolStripMenuItem.PerformClick()
+                   Assert.Equal(6, Ui.Rows(form).Count)
+                   ' Onto a well of another command: the well leaves it, with its rows.
+                   Dim other As WellGroup = Ui.MakeCommand(form, "Other", 3, {"C1"}, {"A2"})
+                   Ui.SelectWells(Ui.Well(form.SourcePlate, "A1"), Ui.Well(form.SourcePlate, "B1"))
+                   Ui.Well(form.DestinationPlate, "A2").TransferHereToolStripMenuItem.PerformClick()
+                   Assert.Empty(other.DestinationWells)
+                   Assert.Equal(8, Ui.Rows(form).Count)
+                   Assert.DoesNotContain(Ui.Rows(form), Function(r) r.EndsWith(",3,Destination plate 96-well,9,3"))
                End Sub)
     End Sub
 
