@@ -732,18 +732,21 @@ Public Class Master
 #Region "CommandBox functions"
 
     ''' <summary>
-    ''' Both plates must exist. Any earlier selection is cleared first, so only the wells of the
-    ''' chosen command stay selected.
+    ''' Does nothing before a source plate exists; the destination plate may be missing. Any
+    ''' earlier selection is cleared first, so only the wells of the chosen command stay selected.
     ''' </summary>
     Private Sub SelectWellsFromCommandBox()
         Dim strCommand As String = CommandBox.SelectedItem
+        If IsNothing(SourcePlate) Then Exit Sub
 
         For Each objWell As Well In SourcePlate.Wells
             objWell.Selected = False
         Next
-        For Each objWell As Well In DestinationPlate.Wells
-            objWell.Selected = False
-        Next
+        If Not IsNothing(DestinationPlate) Then
+            For Each objWell As Well In DestinationPlate.Wells
+                objWell.Selected = False
+            Next
+        End If
 
         For Each objWell As Well In SourcePlate.Wells
             If Not IsNothing(objWell.Group) Then
@@ -753,21 +756,25 @@ Public Class Master
             End If
         Next
 
-        For Each objWell As Well In DestinationPlate.Wells
-            If Not IsNothing(objWell.Group) Then
-                If objWell.Group.GroupName = strCommand Then
-                    objWell.Selected = True
+        If Not IsNothing(DestinationPlate) Then
+            For Each objWell As Well In DestinationPlate.Wells
+                If Not IsNothing(objWell.Group) Then
+                    If objWell.Group.GroupName = strCommand Then
+                        objWell.Selected = True
+                    End If
                 End If
-            End If
-        Next
+            Next
+        End If
 
         For Each objWell As Well In SourcePlate.Wells
             objWell.Invalidate()
         Next
 
-        For Each objWell As Well In DestinationPlate.Wells
-            objWell.Invalidate()
-        Next
+        If Not IsNothing(DestinationPlate) Then
+            For Each objWell As Well In DestinationPlate.Wells
+                objWell.Invalidate()
+            Next
+        End If
     End Sub
 
     '''''''''''''''''''''''''
@@ -795,7 +802,8 @@ Public Class Master
     '''''''''''''''''''''''''''
     Private Sub DeleteAllButton_Click(sender As System.Object, e As System.EventArgs) Handles DeleteAllButton.Click
         If Not IsNothing(SourcePlate) Then
-            ' Clears every group, then unlinks every well on both plates and sets its volume to 0.
+            ' Clears every group, then unlinks every well on both plates (the destination plate
+            ' if there is one) and sets its volume to 0.
             Groups.Clear()
 
             For Each fwwell As Well In SourcePlate.Wells
@@ -804,11 +812,13 @@ Public Class Master
                 fwwell.Invalidate()
             Next
 
-            For Each fwwell As Well In DestinationPlate.Wells
-                fwwell.Group = Nothing
-                fwwell.Volume = 0
-                fwwell.Invalidate()
-            Next
+            If Not IsNothing(DestinationPlate) Then
+                For Each fwwell As Well In DestinationPlate.Wells
+                    fwwell.Group = Nothing
+                    fwwell.Volume = 0
+                    fwwell.Invalidate()
+                Next
+            End If
         End If
 
         UpdateGroupList()
@@ -820,9 +830,9 @@ Public Class Master
     ' PURPOSE    : renames a selected group
     '''''''''''''''''''''''''''
     Private Sub RenameGroupToolStripButton_Click(sender As System.Object, e As System.EventArgs) Handles RenameGroupToolStripButton.Click
-        ' CommandBox is Sorted, so its order differs from Groups and the lookup is by name. An
-        ' item must be selected, or ToString on SelectedItem throws. Only the first group with
-        ' that name is renamed.
+        ' CommandBox is Sorted, so its order differs from Groups and the lookup is by name. With
+        ' no item selected nothing is renamed. Only the first group with that name is renamed.
+        If IsNothing(CommandBox.SelectedItem) Then Exit Sub
         For Each objWellGroup As WellGroup In Groups
             If objWellGroup.GroupName = CommandBox.SelectedItem.ToString() Then
                 If InputText.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -841,6 +851,7 @@ Public Class Master
     ' PURPOSE    : changes colour of selected group
     '''''''''''''''''''''''''''
     Private Sub GroupColorToolStripButton_Click(sender As System.Object, e As System.EventArgs) Handles GroupColorToolStripButton.Click
+        If IsNothing(CommandBox.SelectedItem) Then Exit Sub
         For Each objWellGroup As WellGroup In Groups
             If objWellGroup.GroupName = CommandBox.SelectedItem.ToString() Then
                 If ColorSelectionDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -1096,25 +1107,27 @@ Public Class Master
     Public Sub UpdateCommandTable()
         ' There is one row for each pair of a grouped source well and a destination well of its
         ' group. A group with 3 source and 2 destination wells gives 6 rows, each carrying its
-        ' source well's volume. SourcePlate must be set; DestinationPlate is read only when a
-        ' group has destination wells.
+        ' source well's volume. Without a source plate the table stays empty; DestinationPlate is
+        ' read only when a group has destination wells.
         CommandDataGridView.Rows.Clear()
 
         Dim ZeroVol As Boolean = False
-        For Each objSWWell As Well In SourcePlate.Wells
-            If Not IsNothing(objSWWell.Group) Then
-                ' The warning covers any grouped source well at 0, even one whose group has no
-                ' destination wells and so produces no row.
-                If objSWWell.Volume = 0 Then
-                    ZeroVol = True
+        If Not IsNothing(SourcePlate) Then
+            For Each objSWWell As Well In SourcePlate.Wells
+                If Not IsNothing(objSWWell.Group) Then
+                    ' The warning covers any grouped source well at 0, even one whose group has no
+                    ' destination wells and so produces no row.
+                    If objSWWell.Volume = 0 Then
+                        ZeroVol = True
+                    End If
+                    If objSWWell.Group.DestinationWells.Count > 0 Then
+                        For Each objDWWell As Well In objSWWell.Group.DestinationWells
+                            CommandDataGridView.Rows.Add(objSWWell.SampleID, SourcePlate.PlateName, objSWWell.Position, DestinationPlate.PlateName, objDWWell.Position, objSWWell.Volume)
+                        Next
+                    End If
                 End If
-                If objSWWell.Group.DestinationWells.Count > 0 Then
-                    For Each objDWWell As Well In objSWWell.Group.DestinationWells
-                        CommandDataGridView.Rows.Add(objSWWell.SampleID, SourcePlate.PlateName, objSWWell.Position, DestinationPlate.PlateName, objDWWell.Position, objSWWell.Volume)
-                    Next
-                End If
-            End If
-        Next
+            Next
+        End If
 
         If ZeroVol = True Then
             ReportTextBox.Text = "WARNING! Zero volume transfers are present in commands!"
@@ -1131,8 +1144,7 @@ Public Class Master
     End Sub
 
     Private Sub DestinationPlateNameTextBox_Validated(sender As Object, e As System.EventArgs) Handles DestinationPlateNameTextBox.Validated
-        ' SourcePlate is also required because UpdateCommandTable walks its wells.
-        If Not IsNothing(SourcePlate) AndAlso Not IsNothing(DestinationPlate) Then
+        If Not IsNothing(DestinationPlate) Then
             DestinationPlate.PlateName = DestinationPlateNameTextBox.Text
             UpdateCommandTable()
         End If
@@ -1149,8 +1161,7 @@ Public Class Master
 
     Private Sub DestinationPlateNameTextBox_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles DestinationPlateNameTextBox.KeyDown
         If e.KeyCode = Keys.Enter Then
-            ' SourcePlate is also required because UpdateCommandTable walks its wells.
-            If Not IsNothing(SourcePlate) AndAlso Not IsNothing(DestinationPlate) Then
+            If Not IsNothing(DestinationPlate) Then
                 DestinationPlate.PlateName = DestinationPlateNameTextBox.Text
                 UpdateCommandTable()
             End If

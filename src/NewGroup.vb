@@ -16,16 +16,18 @@ Public Class NewGroup
         ColButton.Enabled = True
 
         ' Only the first selected source well is checked; if it has a group, that group's colour
-        ' becomes the default.
-        For Each W As Well In Master.SourcePlate.Wells
-            If W.Selected = True Then
-                If Not IsNothing(W.Group) Then
-                    Master.ColorSelectionDialog.Color = W.Group.GroupColor
-                End If
+        ' becomes the default. A destination well's menu can open this before any source plate.
+        If Not IsNothing(Master.SourcePlate) Then
+            For Each W As Well In Master.SourcePlate.Wells
+                If W.Selected = True Then
+                    If Not IsNothing(W.Group) Then
+                        Master.ColorSelectionDialog.Color = W.Group.GroupColor
+                    End If
 
-                Exit For
-            End If
-        Next
+                    Exit For
+                End If
+            Next
+        End If
 
         If Mode = 2 Then
             ' An existing group keeps its colour, so the colour button is disabled here.
@@ -65,16 +67,19 @@ Public Class NewGroup
             End If
         Next
 
-        For Each W As Well In Master.DestinationPlate.Wells
-            If W.Selected = True Then
-                If Not IsNothing(W.Group) Then
-                    W.Group.DestinationWells.Remove(W)
+        ' A command can be made before any destination plate; it then has no destination wells.
+        If Not IsNothing(Master.DestinationPlate) Then
+            For Each W As Well In Master.DestinationPlate.Wells
+                If W.Selected = True Then
+                    If Not IsNothing(W.Group) Then
+                        W.Group.DestinationWells.Remove(W)
+                    End If
+                    NG.DestinationWells.Add(W)
+                    W.Group = NG
+                    W.Invalidate()
                 End If
-                NG.DestinationWells.Add(W)
-                W.Group = NG
-                W.Invalidate()
-            End If
-        Next
+            Next
+        End If
 
         ' The group is added even if no wells are selected, and its name is not checked against
         ' existing groups.
@@ -115,16 +120,18 @@ Public Class NewGroup
                     End If
                 Next
 
-                For Each W As Well In Master.DestinationPlate.Wells
-                    If W.Selected = True Then
-                        If Not IsNothing(W.Group) Then
-                            W.Group.DestinationWells.Remove(W)
+                If Not IsNothing(Master.DestinationPlate) Then
+                    For Each W As Well In Master.DestinationPlate.Wells
+                        If W.Selected = True Then
+                            If Not IsNothing(W.Group) Then
+                                W.Group.DestinationWells.Remove(W)
+                            End If
+                            W.Group = NG
+                            NG.DestinationWells.Add(W)
+                            W.Invalidate()
                         End If
-                        W.Group = NG
-                        NG.DestinationWells.Add(W)
-                        W.Invalidate()
-                    End If
-                Next
+                    Next
+                End If
             End If
         End If
 

@@ -323,16 +323,19 @@ Public Class Well
         End If
 
         ' With Shift on a grouped well, both plates are repainted because group selection spans
-        ' both. Shift on an ungrouped well repaints nothing.
+        ' both. Shift on an ungrouped well repaints nothing. A command can exist before any
+        ' destination plate.
         If (Master.WellShiftKey = True) Then
             If Not (IsNothing(MyGroup)) Then
                 SelectAllWellsFromTheSameGroup(MyGroup.GroupName)
                 For Each w As Well In Master.SourcePlate.Wells
                     w.Invalidate()
                 Next
-                For Each w As Well In Master.DestinationPlate.Wells
-                    w.Invalidate()
-                Next
+                If Not (IsNothing(Master.DestinationPlate)) Then
+                    For Each w As Well In Master.DestinationPlate.Wells
+                        w.Invalidate()
+                    Next
+                End If
             End If
         Else
             For Each w As Well In objMyPlate.Wells
@@ -383,9 +386,11 @@ Public Class Well
         For Each w As Well In Master.SourcePlate.Wells
             w.Selected = False
         Next
-        For Each w As Well In Master.DestinationPlate.Wells
-            w.Selected = False
-        Next
+        If Not (IsNothing(Master.DestinationPlate)) Then
+            For Each w As Well In Master.DestinationPlate.Wells
+                w.Selected = False
+            Next
+        End If
 
         For Each w As Well In Master.SourcePlate.Wells
             If Not (IsNothing(w.Group)) Then
@@ -394,13 +399,15 @@ Public Class Well
                 End If
             End If
         Next
-        For Each w As Well In Master.DestinationPlate.Wells
-            If Not (IsNothing(w.Group)) Then
-                If (w.Group.GroupName = TargetGroupName) Then
-                    w.Selected = True
+        If Not (IsNothing(Master.DestinationPlate)) Then
+            For Each w As Well In Master.DestinationPlate.Wells
+                If Not (IsNothing(w.Group)) Then
+                    If (w.Group.GroupName = TargetGroupName) Then
+                        w.Selected = True
+                    End If
                 End If
-            End If
-        Next
+            Next
+        End If
     End Sub
 
     Private Sub Well_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
@@ -451,18 +458,22 @@ Public Class Well
     End Sub
 
     Private Sub AssignToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AssignToolStripMenuItem.Click
-        ' Selections on the other plate are cleared and repainted before the dialog opens. This
-        ' plate's selection is kept.
+        ' Selections on the other plate, if there is one, are cleared and repainted before the
+        ' dialog opens. This plate's selection is kept.
         If (objMyPlate.IsDestination) Then
-            For Each w As Well In Master.SourcePlate.Wells
-                w.Selected = False
-                w.Invalidate()
-            Next
+            If Not (IsNothing(Master.SourcePlate)) Then
+                For Each w As Well In Master.SourcePlate.Wells
+                    w.Selected = False
+                    w.Invalidate()
+                Next
+            End If
         Else
-            For Each w As Well In Master.DestinationPlate.Wells
-                w.Selected = False
-                w.Invalidate()
-            Next
+            If Not (IsNothing(Master.DestinationPlate)) Then
+                For Each w As Well In Master.DestinationPlate.Wells
+                    w.Selected = False
+                    w.Invalidate()
+                Next
+            End If
         End If
 
         NewGroup.NameTextBox.Text = ""
@@ -492,12 +503,14 @@ Public Class Well
         If (objMyPlate.IsDestination) Then
             ChangeVolumeToolStripMenuItem.Visible = False
             Dim IsVisible As Boolean = False
-            For Each w As Well In Master.SourcePlate.Wells
-                If (w.Selected = True) Then
-                    IsVisible = True
-                    Exit For
-                End If
-            Next
+            If Not (IsNothing(Master.SourcePlate)) Then
+                For Each w As Well In Master.SourcePlate.Wells
+                    If (w.Selected = True) Then
+                        IsVisible = True
+                        Exit For
+                    End If
+                Next
+            End If
             TransferHereToolStripMenuItem.Visible = IsVisible
         Else
             ChangeVolumeToolStripMenuItem.Visible = True

@@ -81,6 +81,54 @@ Public Class CommandTests
     End Sub
 
     <Fact>
+    Sub CommandsWorkOnASourcePlateAlone()
+        Ui.Run(Sub()
+                   Dim form As Master = Ui.ShowMaster()
+                   form.New96wellSource.PerformClick()
+                   Dim mix As WellGroup = Ui.MakeCommand(form, "Mix", 7, {"A1", "B1"}, {})
+                   Ui.Click(Ui.Well(form.SourcePlate, "C1"))
+                   Ui.AnswerNewGroup("Mix", 7)
+                   Ui.Well(form.SourcePlate, "C1").AssignToolStripMenuItem.PerformClick()
+                   Assert.Equal({"A1", "B1", "C1"}, mix.SourceWells.Select(Function(w) w.AlphaNumericPostion))
+                   Assert.Empty(Ui.Rows(form))
+                   Ui.Click(Ui.Well(form.SourcePlate, "H12"))
+                   Ui.Key(Ui.Well(form.SourcePlate, "A1"), "OnKeyDown", Keys.ShiftKey Or Keys.Shift)
+                   Ui.Click(Ui.Well(form.SourcePlate, "A1"))
+                   Ui.Key(Ui.Well(form.SourcePlate, "A1"), "OnKeyUp", Keys.ShiftKey)
+                   Assert.Equal({"A1", "B1", "C1"}, Ui.Selected(form.SourcePlate))
+                   Ui.Click(Ui.Well(form.SourcePlate, "H12"))
+                   form.CommandBox.SelectedItem = "Mix"
+                   Ui.Raise(form.CommandBox, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+                   Assert.Equal({"A1", "B1", "C1"}, Ui.Selected(form.SourcePlate))
+                   form.DeleteAllButton.PerformClick()
+                   Assert.Empty(form.Groups)
+                   Assert.Equal(0, form.CommandBox.Items.Count)
+                   Assert.Null(Ui.Well(form.SourcePlate, "A1").Group)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Sub ToolbarAndDestinationWellMenuWorkBeforeAnySourcePlate()
+        Ui.Run(Sub()
+                   Dim form As Master = Ui.ShowMaster()
+                   Ui.Raise(form.CommandBox, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+                   form.New96wellTarget.PerformClick()
+                   form.SetTotalVolumeButton.PerformClick()
+                   form.UpdateToolStripButton.PerformClick()
+                   form.DestinationPlateNameTextBox.Text = "Assay"
+                   Ui.Key(form.DestinationPlateNameTextBox, "OnKeyDown", Keys.Enter)
+                   Assert.Equal("Assay", form.DestinationPlate.PlateName)
+                   Dim target As Well = Ui.Well(form.DestinationPlate, "A1")
+                   Ui.Raise(target.WellContextMenuStrip, "OnOpening", New System.ComponentModel.CancelEventArgs())
+                   Assert.False(target.TransferHereToolStripMenuItem.Available)
+                   Ui.AnswerNewGroup("", 7)
+                   target.AssignToolStripMenuItem.PerformClick()
+                   Assert.Empty(form.Groups)
+                   Assert.Empty(Ui.Rows(form))
+               End Sub)
+    End Sub
+
+    <Fact>
     Sub SetVolumeToPlateSetsEverySourceWellAndDestinationTotalsFollow()
         Ui.Run(Sub()
                    Dim form As Master = Ui.ShowPlates()
@@ -138,6 +186,10 @@ Public Class CommandTests
                    Dim mix As WellGroup = Ui.MakeCommand(form, "Mix", 7, {"A1", "B1"}, {"C3"})
                    Ui.MakeCommand(form, "Other", 3, {"A2"}, {"A2"})
                    Ui.MakeCommand(form, "Third", 2, {"A3"}, {"A3"})
+                   ' With no command selected, rename and colour do nothing.
+                   form.RenameGroupToolStripButton.PerformClick()
+                   form.GroupColorToolStripButton.PerformClick()
+                   Assert.Equal("Mix", mix.GroupName)
                    form.CommandBox.SelectedItem = "Mix"
                    Ui.Raise(form.CommandBox, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
                    Assert.Equal({"A1", "B1", "C3"}, Ui.Selected(form.SourcePlate, form.DestinationPlate))
