@@ -257,134 +257,140 @@ Public Class Master
             ' as "<Well\>". Plate sections must come before groups, because <SW> and <DW> look
             ' wells up in the plates created earlier in the file. A source tag after the groups
             ' would clear them again through InitializeNew...Source.
-            While strrdr.Peek > -1
-                tmpLine = strrdr.ReadLine
+            ' A file that can't be parsed is reported; the views below are still rebuilt and the
+            ' file is closed.
+            Try
+                While strrdr.Peek > -1
+                    tmpLine = strrdr.ReadLine
 
-                ' InitializeNew96Source clears Groups, so a file with a source section replaces
-                ' the current commands. The line right after the tag must be "PlateName=...".
-                If tmpLine = "<SourcePlate96>" Then
-                    InitializeNew96Source()
-                    SourcePlate.PlateName = strrdr.ReadLine.Split("=")(1)
-                    SourcePlateNameTextBox.Text = SourcePlate.PlateName
-                    SourcePlateLocal = True
-                End If
-
-                If tmpLine = "<SourcePlate384>" Then
-                    InitializeNew384Source()
-                    SourcePlate.PlateName = strrdr.ReadLine.Split("=")(1)
-                    SourcePlateNameTextBox.Text = SourcePlate.PlateName
-                    SourcePlateLocal = True
-                End If
-
-                If tmpLine = "<SourcePlate\>" Then
-                    SourcePlateLocal = False
-                End If
-
-                If tmpLine = "<Well>" Then
-                    'positon, sampleid, volume, value, highlight
-                    tmpIntValue = strrdr.ReadLine.Split("=")(1)
-                    PlateID = strrdr.ReadLine.Split("=")(1)
-                    xdimvol = strrdr.ReadLine.Split("=")(1)
-                    val = strrdr.ReadLine.Split("=")(1)
-                    ' Files in the old format have no Highlighted line. In that case highlight
-                    ' keeps its initial False for every well.
-                    If OldFormat = False Then
-                        highlight = strrdr.ReadLine.Split("=")(1)
+                    ' InitializeNew96Source clears Groups, so a file with a source section replaces
+                    ' the current commands. The line right after the tag must be "PlateName=...".
+                    If tmpLine = "<SourcePlate96>" Then
+                        InitializeNew96Source()
+                        SourcePlate.PlateName = strrdr.ReadLine.Split("=")(1)
+                        SourcePlateNameTextBox.Text = SourcePlate.PlateName
+                        SourcePlateLocal = True
                     End If
-                    If SourcePlateLocal = True Then
+
+                    If tmpLine = "<SourcePlate384>" Then
+                        InitializeNew384Source()
+                        SourcePlate.PlateName = strrdr.ReadLine.Split("=")(1)
+                        SourcePlateNameTextBox.Text = SourcePlate.PlateName
+                        SourcePlateLocal = True
+                    End If
+
+                    If tmpLine = "<SourcePlate\>" Then
+                        SourcePlateLocal = False
+                    End If
+
+                    If tmpLine = "<Well>" Then
+                        'positon, sampleid, volume, value, highlight
+                        tmpIntValue = strrdr.ReadLine.Split("=")(1)
+                        PlateID = strrdr.ReadLine.Split("=")(1)
+                        xdimvol = strrdr.ReadLine.Split("=")(1)
+                        val = strrdr.ReadLine.Split("=")(1)
+                        ' Files in the old format have no Highlighted line. In that case highlight
+                        ' keeps its initial False for every well.
+                        If OldFormat = False Then
+                            highlight = strrdr.ReadLine.Split("=")(1)
+                        End If
+                        If SourcePlateLocal = True Then
+                            For Each objWell As Well In SourcePlate.Wells
+                                If objWell.Position = tmpIntValue Then
+                                    objWell.SampleID = PlateID
+                                    objWell.Volume = xdimvol
+                                    objWell.MyValue = val
+                                    objWell.Highlighted = highlight
+                                    Exit For
+                                End If
+                            Next
+                        End If
+
+                        If DestinationPlateLocal = True Then
+                            For Each objWell As Well In DestinationPlate.Wells
+                                If objWell.Position = tmpIntValue Then
+                                    objWell.SampleID = PlateID
+                                    objWell.Volume = xdimvol
+                                    objWell.MyValue = val
+                                    objWell.Highlighted = highlight
+                                    Exit For
+                                End If
+                            Next
+                        End If
+                    End If
+
+                    If tmpLine = "<DestinationPlate96>" Then
+                        InitializeNew96Destination()
+                        DestinationPlate.PlateName = strrdr.ReadLine.Split("=")(1)
+                        DestinationPlateNameTextBox.Text = DestinationPlate.PlateName
+                        DestinationPlateLocal = True
+                        ' A destination section ends any open source section, so each following <Well>
+                        ' goes to the destination plate only.
+                        SourcePlateLocal = False
+                    End If
+
+                    If tmpLine = "<DestinationPlate384>" Then
+                        InitializeNew384Destination()
+                        DestinationPlate.PlateName = strrdr.ReadLine.Split("=")(1)
+                        DestinationPlateNameTextBox.Text = DestinationPlate.PlateName
+                        DestinationPlateLocal = True
+                        SourcePlateLocal = False
+                    End If
+
+                    If tmpLine = "<DestinationPlate\>" Then
+                        DestinationPlateLocal = False
+                    End If
+
+                    If tmpLine = "<Group>" Then
+                        groupname = strrdr.ReadLine.Split("=")(1)
+                        ' The line is "Color=" followed by Color.ToString(), so Substring(6) drops the
+                        ' six characters of "Color=" and leaves text such as "Color [Red]" or "Color
+                        ' [A=255, R=10, G=20, B=30]".
+                        colourstring = strrdr.ReadLine.Substring(6)
+                        groupcolor = DetectColor(colourstring)
+
+                        GroupSourceWells = New List(Of Well)
+                        GroupDestinationWells = New List(Of Well)
+
+                        tmpGroup = New WellGroup
+                        tmpGroup.GroupName = groupname
+                        tmpGroup.GroupColor = groupcolor
+                        tmpGroup.SourceWells = GroupSourceWells
+                        tmpGroup.DestinationWells = GroupDestinationWells
+                        Groups.Add(tmpGroup)
+                    End If
+
+                    If tmpLine = "<SW>" Then
+                        PlateSW = strrdr.ReadLine.Split("=")(1)
+                        ' Every source well whose Position matches is linked both ways: the group
+                        ' lists the well, and the well points back to the group.
                         For Each objWell As Well In SourcePlate.Wells
-                            If objWell.Position = tmpIntValue Then
-                                objWell.SampleID = PlateID
-                                objWell.Volume = xdimvol
-                                objWell.MyValue = val
-                                objWell.Highlighted = highlight
-                                Exit For
+                            If objWell.Position = PlateSW Then
+                                tmpGroup.SourceWells.Add(objWell)
+                                objWell.Group = tmpGroup
                             End If
                         Next
+                        PlateSW = 0
                     End If
 
-                    If DestinationPlateLocal = True Then
+                    If tmpLine = "<DW>" Then
+                        PlateSW = strrdr.ReadLine.Split("=")(1)
                         For Each objWell As Well In DestinationPlate.Wells
-                            If objWell.Position = tmpIntValue Then
-                                objWell.SampleID = PlateID
-                                objWell.Volume = xdimvol
-                                objWell.MyValue = val
-                                objWell.Highlighted = highlight
-                                Exit For
+                            If objWell.Position = PlateSW Then
+                                tmpGroup.DestinationWells.Add(objWell)
+                                objWell.Group = tmpGroup
                             End If
                         Next
+                        PlateSW = 0
                     End If
-                End If
 
-                If tmpLine = "<DestinationPlate96>" Then
-                    InitializeNew96Destination()
-                    DestinationPlate.PlateName = strrdr.ReadLine.Split("=")(1)
-                    DestinationPlateNameTextBox.Text = DestinationPlate.PlateName
-                    DestinationPlateLocal = True
-                    ' A destination section ends any open source section, so each following <Well>
-                    ' goes to the destination plate only.
-                    SourcePlateLocal = False
-                End If
-
-                If tmpLine = "<DestinationPlate384>" Then
-                    InitializeNew384Destination()
-                    DestinationPlate.PlateName = strrdr.ReadLine.Split("=")(1)
-                    DestinationPlateNameTextBox.Text = DestinationPlate.PlateName
-                    DestinationPlateLocal = True
-                    SourcePlateLocal = False
-                End If
-
-                If tmpLine = "<DestinationPlate\>" Then
-                    DestinationPlateLocal = False
-                End If
-
-                If tmpLine = "<Group>" Then
-                    groupname = strrdr.ReadLine.Split("=")(1)
-                    ' The line is "Color=" followed by Color.ToString(), so Substring(6) drops the
-                    ' six characters of "Color=" and leaves text such as "Color [Red]" or "Color
-                    ' [A=255, R=10, G=20, B=30]".
-                    colourstring = strrdr.ReadLine.Substring(6)
-                    groupcolor = DetectColor(colourstring)
-
-                    GroupSourceWells = New List(Of Well)
-                    GroupDestinationWells = New List(Of Well)
-
-                    tmpGroup = New WellGroup
-                    tmpGroup.GroupName = groupname
-                    tmpGroup.GroupColor = groupcolor
-                    tmpGroup.SourceWells = GroupSourceWells
-                    tmpGroup.DestinationWells = GroupDestinationWells
-                    Groups.Add(tmpGroup)
-                End If
-
-                If tmpLine = "<SW>" Then
-                    PlateSW = strrdr.ReadLine.Split("=")(1)
-                    ' Every source well whose Position matches is linked both ways: the group
-                    ' lists the well, and the well points back to the group.
-                    For Each objWell As Well In SourcePlate.Wells
-                        If objWell.Position = PlateSW Then
-                            tmpGroup.SourceWells.Add(objWell)
-                            objWell.Group = tmpGroup
-                        End If
-                    Next
-                    PlateSW = 0
-                End If
-
-                If tmpLine = "<DW>" Then
-                    PlateSW = strrdr.ReadLine.Split("=")(1)
-                    For Each objWell As Well In DestinationPlate.Wells
-                        If objWell.Position = PlateSW Then
-                            tmpGroup.DestinationWells.Add(objWell)
-                            objWell.Group = tmpGroup
-                        End If
-                    Next
-                    PlateSW = 0
-                End If
-
-                If tmpLine = "<Group\>" Then
-                    tmpGroup = Nothing
-                End If
-            End While
+                    If tmpLine = "<Group\>" Then
+                        tmpGroup = Nothing
+                    End If
+                End While
+            Catch ex As Exception
+                MsgBox("Could not read the project: " & ex.Message)
+            End Try
 
             ' Volumes of grouped destination wells are recomputed from the loaded source volumes,
             ' replacing the Volume saved for them.
@@ -490,6 +496,7 @@ Public Class Master
             'fill with samples
             Dim tmpWellObj As Well = Nothing
             For Each drWell As DrOligoWells In DrOligoList
+                tmpWellObj = Nothing
                 For Each objWell As Well In SourcePlate.Wells
                     ' The source well is found by the alphanumeric position given in the report.
                     If objWell.AlphaNumericPostion = drWell.AlphaNumericPosition Then
@@ -501,7 +508,8 @@ Public Class Master
                 tmpGroupName = drWell.SampleID.Split("-")(0)
 
                 For Each objGroup As WellGroup In objGroups
-                    If objGroup.GroupName = tmpGroupName Then
+                    ' A line whose position names no well (a header, say) fills nothing.
+                    If objGroup.GroupName = tmpGroupName AndAlso Not IsNothing(tmpWellObj) Then
                         ' Only source wells are filled here. The groups get no destination wells,
                         ' so the command table stays empty until destination wells are added.
                         tmpWellObj.SampleID = drWell.SampleID
@@ -512,6 +520,8 @@ Public Class Master
                 Next
             Next
 
+            ' Groups made only from such lines have no wells.
+            ClearEmptyGroups()
             UpdateGroupList()
 
             ' Repaint so the new sample IDs and group colours show.
@@ -679,6 +689,7 @@ Public Class Master
         If Not IsNothing(SourcePlate) Then
             ' Every source well gets the volume, grouped or not. Destination wells follow through
             ' Update_DW_Volume.
+            If Not IsNumeric(TotalVolumeTextBox.Text) Then MsgBox("Volume must be a number!") : Exit Sub
             For Each objWell As Well In SourcePlate.Wells
                 objWell.Volume = CInt(TotalVolumeTextBox.Text)
                 objWell.Invalidate()
@@ -880,7 +891,8 @@ Public Class Master
 
         If InputText.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' CInt rounds a .5 to the nearest even integer, e.g. "2.5" gives 2 and "3.5" gives 4.
-            ' Text that is not a number throws before any well changes.
+            ' Text that is not a number is refused before any well changes.
+            If Not IsNumeric(InputText.InputTextBox.Text) Then MsgBox("Volume must be a number!") : Exit Sub
             targetvol = CInt(InputText.InputTextBox.Text)
         Else
             Exit Sub
@@ -1175,9 +1187,10 @@ Public Class Master
     Private Sub VTextBox_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles VTextBox.KeyDown
         If e.KeyCode = Keys.Enter Then
             If Not IsNothing(SourcePlate) Then
-                ' Applies to selected source wells only, and the text must be numeric for CInt.
+                ' Applies to selected source wells only; text that is not a number is refused.
                 For Each well As Well In SourcePlate.Wells
                     If well.Selected = True Then
+                        If Not IsNumeric(VTextBox.Text) Then MsgBox("Volume must be a number!") : Exit Sub
                         well.Volume = CInt(VTextBox.Text)
                         well.Invalidate()
                     End If
@@ -1197,6 +1210,7 @@ Public Class Master
         If Not IsNothing(SourcePlate) Then
             For Each objWell As Well In SourcePlate.Wells
                 If objWell.Selected = True Then
+                    If Not IsNumeric(VTextBox.Text) Then MsgBox("Volume must be a number!") : Exit Sub
                     objWell.Volume = CInt(VTextBox.Text)
                     objWell.Invalidate()
                 End If

@@ -42,8 +42,7 @@ Public Class NewGroup
     End Sub
 
     Private Sub CreateNewGroup()
-        ' CInt throws on text that isn't a number before any well is changed, so the plates stay
-        ' untouched.
+        ' OKButton_Click has checked that the volume is a number.
         Dim Vol As Integer = CInt(VolumeTextBox.Text)
         Dim NG As New WellGroup
 
@@ -87,6 +86,13 @@ Public Class NewGroup
     End Sub
 
     Private Sub OKButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OKButton.Click
+        ' Modes 1 and 2 set the volume; text that is not a number keeps the dialog open, and no
+        ' well is changed.
+        If (Mode = 1 Or Mode = 2) AndAlso Not IsNumeric(VolumeTextBox.Text) Then
+            MsgBox("Volume must be a number!")
+            Exit Sub
+        End If
+
         If Mode = 1 Then
             CreateNewGroup()
         End If

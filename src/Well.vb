@@ -482,8 +482,9 @@ Public Class Well
     End Sub
 
     Private Sub ChangeVolumeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChangeVolumeToolStripMenuItem.Click
-        ' CInt throws on non-numeric input and rounds halves to even, e.g. "2.5" becomes 2.
+        ' Text that is not a number is refused; CInt rounds halves to even, e.g. "2.5" becomes 2.
         If InputText.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            If Not IsNumeric(InputText.InputTextBox.Text) Then MsgBox("Volume must be a number!") : Exit Sub
             For Each w As Well In objMyPlate.Wells
                 If (w.Selected = True) Then
                     w.Volume = CInt(InputText.InputTextBox.Text)

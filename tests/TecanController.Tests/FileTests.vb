@@ -65,6 +65,26 @@ Public Class FileTests
     End Sub
 
     <Fact>
+    Sub ProjectWithoutSourcePlateOpensAndAnUnreadableOneIsReportedAndReleased()
+        Dim folder As String = Ui.TempFolder()
+        Dim project As String = Path.Combine(folder, "target.txt"), old As String = Path.Combine(folder, "old.txt")
+        File.WriteAllLines(project, {"<DestinationPlate96>", "PlateName=Target", "<Well>", "Position=3", "SampleID=D-3", "Volume=0", "Value=0", "Highlighted=False", "<Well\>", "<DestinationPlate\>"})
+        File.WriteAllLines(old, {"<SourcePlate96>", "PlateName=Old", "<Well>", "Position=2", "SampleID=S-1", "Volume=5", "Value=0", "<Well\>", "<SourcePlate\>"})
+        Ui.Run(Sub()
+                   Dim form As Master = Open(Function(f) f.LoadProjectToolStripMenuItem, project)
+                   Assert.Null(form.SourcePlate)
+                   Assert.Equal("D-3", Ui.Well(form.DestinationPlate, "C1").SampleID)
+               End Sub)
+        Ui.Run(Sub()
+                   Dim seen As New List(Of String)
+                   Ui.AnswerMessage(seen)
+                   Dim form As Master = Open(Function(f) f.LoadProjectToolStripMenuItem, old)
+                   Assert.StartsWith("Could not read the project: ", seen.Single())
+                   File.Open(old, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose()
+               End Sub)
+    End Sub
+
+    <Fact>
     Sub AutosaveMenuTogglesTimerAndSettingAndATickWritesTheProject()
         Dim folder As String = Ui.TempFolder()
         Directory.CreateDirectory(Path.Combine(folder, "Autosave"))

@@ -30,13 +30,15 @@ Public Class ImportTests
     End Sub
 
     <Fact>
-    Sub LineWithOneFieldIsShownAndSkipped()
+    Sub LinesWithOneFieldOrNoWellAreSkipped()
         Ui.Run(Sub()
                    Dim seen As New List(Of String)
                    Ui.AnswerMessage(seen)
-                   Dim form As Master = Import("A1" & vbTab & "ABC-01", "broken", "B1" & vbTab & "ABC-02")
+                   Dim form As Master = Import("Well" & vbTab & "Sample ID", "A1" & vbTab & "ABC-01", "Z9" & vbTab & "XYZ-01", "broken", "B1" & vbTab & "ABC-02")
                    Assert.Equal({"broken"}, seen)
+                   Assert.Equal({"ABC"}, form.CommandBox.Items.Cast(Of String))
                    Assert.Equal({"A1", "B1"}, form.Groups.Single().SourceWells.Select(Function(w) w.AlphaNumericPostion))
+                   Assert.Equal("ABC-01", Ui.Well(form.SourcePlate, "A1").SampleID)
                End Sub)
     End Sub
 End Class

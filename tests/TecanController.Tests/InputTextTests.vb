@@ -50,6 +50,45 @@ Public Class InputTextTests
     End Sub
 
     <Fact>
+    Sub VolumesThatAreNotNumbersAreRefusedWithAMessage()
+        Ui.Run(Sub()
+                   Dim form As Master = Ui.ShowPlates()
+                   Dim seen As New List(Of String)
+                   Ui.SelectWells(Ui.Well(form.SourcePlate, "A1"), Ui.Well(form.SourcePlate, "B1"))
+                   Ui.Answer(Function(f) TypeOf f Is NewGroup,
+                             Sub(f)
+                                 Dim dialog As NewGroup = f
+                                 dialog.NameTextBox.Text = "Mix"
+                                 dialog.VolumeTextBox.Text = "seven"
+                                 Ui.AnswerMessage(seen)
+                                 dialog.OKButton.PerformClick()
+                                 dialog.VolumeTextBox.Text = "7"
+                                 dialog.OKButton.PerformClick()
+                             End Sub)
+                   form.SetTargetWellsToolStripButton.PerformClick()
+                   Assert.Single(form.Groups)
+                   Ui.Click(Ui.Well(form.SourcePlate, "A1"))
+                   Ui.AnswerInput("")
+                   Ui.AnswerMessage(seen)
+                   Ui.Well(form.SourcePlate, "A1").ChangeVolumeToolStripMenuItem.PerformClick()
+                   form.CommandBox.SetItemChecked(0, True)
+                   Ui.AnswerInput("x")
+                   Ui.AnswerMessage(seen)
+                   form.SetGroupVolToolStripButton.PerformClick()
+                   form.VTextBox.Text = "x"
+                   Ui.AnswerMessage(seen)
+                   Ui.Key(form.VTextBox, "OnKeyDown", Keys.Enter)
+                   Ui.AnswerMessage(seen)
+                   Ui.Raise(form.VTextBox, "OnValidated", EventArgs.Empty)
+                   form.TotalVolumeTextBox.Text = ""
+                   Ui.AnswerMessage(seen)
+                   form.SetTotalVolumeButton.PerformClick()
+                   Assert.Equal(Enumerable.Repeat("Volume must be a number!", 6), seen)
+                   Assert.True(form.SourcePlate.Wells.All(Function(w) w.Volume = If(w.Group Is Nothing, 0, 7)))
+               End Sub)
+    End Sub
+
+    <Fact>
     Sub CancelLeavesNamesAndVolumesAsTheyWere()
         Ui.Run(Sub()
                    Dim form As Master = Ui.ShowPlates()
