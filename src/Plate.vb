@@ -14,6 +14,7 @@ Public Class Plate
     Private listWells As List(Of Well) = Nothing
     Private MyPlateType As Integer = 0
     Private LabelFont As Font = New Font("Microsoft Sans Serif", 9, FontStyle.Bold)
+    Private LinePen As Pen = New Pen(Color.Black, 2)
     Private bIsDestination As Boolean = False
 
     Private intMouseDown_X As Integer = 0
@@ -343,7 +344,7 @@ Public Class Plate
                             ' Horizontal lines are drawn on the top edge of rows B, F, L and P, at
                             ' Y 50, 150, 300 and 400. They start at X 15 to stay clear of the
                             ' letter labels and run to the current width, so they follow a resize.
-                            e.Graphics.DrawLine(New Pen(Color.Black, 2), New Point(15, intPointY), New Point(Me.Width, intPointY))
+                            e.Graphics.DrawLine(LinePen, New Point(15, intPointY), New Point(Me.Width, intPointY))
                         Case 3
                             strLetter = "C"
                         Case 4
@@ -353,7 +354,7 @@ Public Class Plate
                         Case 6
                             strLetter = "F"
 
-                            e.Graphics.DrawLine(New Pen(Color.Black, 2), New Point(15, intPointY), New Point(Me.Width, intPointY))
+                            e.Graphics.DrawLine(LinePen, New Point(15, intPointY), New Point(Me.Width, intPointY))
                         Case 7
                             strLetter = "G"
                         Case 8
@@ -367,7 +368,7 @@ Public Class Plate
                         Case 12
                             strLetter = "L"
 
-                            e.Graphics.DrawLine(New Pen(Color.Black, 2), New Point(15, intPointY), New Point(Me.Width, intPointY))
+                            e.Graphics.DrawLine(LinePen, New Point(15, intPointY), New Point(Me.Width, intPointY))
                         Case 13
                             strLetter = "M"
                         Case 14
@@ -377,7 +378,7 @@ Public Class Plate
                         Case 16
                             strLetter = "P"
 
-                            e.Graphics.DrawLine(New Pen(Color.Black, 2), New Point(15, intPointY), New Point(Me.Width, intPointY))
+                            e.Graphics.DrawLine(LinePen, New Point(15, intPointY), New Point(Me.Width, intPointY))
                     End Select
 
                     e.Graphics.DrawString(strLetter, LabelFont, Brushes.Black, 5, intPointY)
@@ -393,17 +394,17 @@ Public Class Plate
                             ' Vertical lines are drawn on the left edge of columns 3, 7, 11, 15,
                             ' 19 and 23, at X 75, 175, 275, 375, 475 and 575. Each line is drawn
                             ' before that column's number.
-                            e.Graphics.DrawLine(New Pen(Color.Black, 2), New Point(intPointX, 15), New Point(intPointX, Me.Height))
+                            e.Graphics.DrawLine(LinePen, New Point(intPointX, 15), New Point(intPointX, Me.Height))
                         Case 7
-                            e.Graphics.DrawLine(New Pen(Color.Black, 2), New Point(intPointX, 15), New Point(intPointX, Me.Height))
+                            e.Graphics.DrawLine(LinePen, New Point(intPointX, 15), New Point(intPointX, Me.Height))
                         Case 11
-                            e.Graphics.DrawLine(New Pen(Color.Black, 2), New Point(intPointX, 15), New Point(intPointX, Me.Height))
+                            e.Graphics.DrawLine(LinePen, New Point(intPointX, 15), New Point(intPointX, Me.Height))
                         Case 15
-                            e.Graphics.DrawLine(New Pen(Color.Black, 2), New Point(intPointX, 15), New Point(intPointX, Me.Height))
+                            e.Graphics.DrawLine(LinePen, New Point(intPointX, 15), New Point(intPointX, Me.Height))
                         Case 19
-                            e.Graphics.DrawLine(New Pen(Color.Black, 2), New Point(intPointX, 15), New Point(intPointX, Me.Height))
+                            e.Graphics.DrawLine(LinePen, New Point(intPointX, 15), New Point(intPointX, Me.Height))
                         Case 23
-                            e.Graphics.DrawLine(New Pen(Color.Black, 2), New Point(intPointX, 15), New Point(intPointX, Me.Height))
+                            e.Graphics.DrawLine(LinePen, New Point(intPointX, 15), New Point(intPointX, Me.Height))
                     End Select
 
                     e.Graphics.DrawString(intColumn, LabelFont, Brushes.Black, intPointX, 5)
@@ -415,10 +416,12 @@ Public Class Plate
     Private Sub Plate_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseClick
         ' Wells are child controls, so clicks on a well go to that well and do not reach this
         ' handler. Only a click on the plate background clears the selection. Each well is
-        ' invalidated so it repaints unselected.
-        For Each Well As Well In listWells
-            Well.Selected = False
-            Well.Invalidate()
-        Next
+        ' invalidated so it repaints unselected. A plate of another type has no wells.
+        If Not IsNothing(listWells) Then
+            For Each Well As Well In listWells
+                Well.Selected = False
+                Well.Invalidate()
+            Next
+        End If
     End Sub
 End Class

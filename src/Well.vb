@@ -193,12 +193,15 @@ Public Class Well
         ' ungrouped well draws neither.
         If (bHighlighted = True) Then
             If Not (IsNothing(MyGroup)) Then
-                e.Graphics.DrawLine(New System.Drawing.Pen(MyGroup.GroupColor, 2), New Point(0, 0), New Point(Width, Height))
+                Using HighlightPen As New System.Drawing.Pen(MyGroup.GroupColor, 2)
+                    e.Graphics.DrawLine(HighlightPen, New Point(0, 0), New Point(Width, Height))
+                End Using
             End If
         Else
             If Not (IsNothing(MyGroup)) Then
                 Dim LinBrush As New System.Drawing.Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(Width, Height), Color.White, MyGroup.GroupColor)
                 e.Graphics.FillEllipse(LinBrush, 0, 0, Width, Height)
+                LinBrush.Dispose()
             End If
         End If
 
@@ -207,7 +210,9 @@ Public Class Well
                 ' Selection ring uses the inverted group colour with the alpha kept, e.g. group
                 ' (255, 200, 0) gives a ring of (0, 55, 255).
                 Dim Bask As Color = Color.FromArgb(MyGroup.GroupColor.A, 255 - MyGroup.GroupColor.R, 255 - MyGroup.GroupColor.G, 255 - MyGroup.GroupColor.B)
-                e.Graphics.DrawEllipse(New Drawing.Pen(Bask, 4), 0, 0, Width, Height)
+                Using BaskPen As New Drawing.Pen(Bask, 4)
+                    e.Graphics.DrawEllipse(BaskPen, 0, 0, Width, Height)
+                End Using
             Else
                 e.Graphics.DrawEllipse(SelectionPen, 0, 0, Width, Height)
             End If
@@ -241,7 +246,7 @@ Public Class Well
                 ' Position is centred at one third of the height, and volume near 65 % of it.
                 e.Graphics.DrawString(CStr(intPosition), LText, Brushes.Black, Me.Width / 2 - LTextSize.Width / 2, Me.Height / 3 - LTextSize.Height / 3)
 
-                VolTextSize = e.Graphics.MeasureString(CStr(intVolume), LText)
+                VolTextSize = e.Graphics.MeasureString(CStr(intVolume), Vol)
                 e.Graphics.DrawString(CStr(intVolume), Vol, Brushes.Black, Me.Width / 2 - VolTextSize.Width / 2, Me.Height * 0.65 - VolTextSize.Height / 3)
 
             Case "Sample name"
