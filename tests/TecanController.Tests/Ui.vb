@@ -27,6 +27,13 @@ Module Ui
                                          For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                                              f.Dispose()
                                          Next
+                                         ' The wells' fonts are freed while the thread that made them
+                                         ' lives: under Mono, freeing them later can crash the process.
+                                         With Global.TecanController.My.MyProject.Forms
+                                             .Master = Nothing : .NewGroup = Nothing : .InputText = Nothing
+                                         End With
+                                         GC.Collect()
+                                         GC.WaitForPendingFinalizers()
                                      End Try
                                  End Sub)
         worker.SetApartmentState(ApartmentState.STA)
