@@ -234,13 +234,10 @@ Public Class Master
             Dim SourcePlateLocal As Boolean = False
             Dim DestinationPlateLocal As Boolean = False
 
-            Dim SourcePlateExists As Boolean = False
-            Dim DestinationPlateExists As Boolean = False
-
-            Dim PlateID As String = ""
-            Dim PlateSW As Integer = 0 'for Source plates' volume
-            Dim xdimvol As Integer = 0
-            Dim val As Single = 0
+            Dim WellSampleID As String = ""
+            Dim GroupWellPosition As Integer = 0 'position of a group's source or destination well
+            Dim WellVolume As Integer = 0
+            Dim WellValue As Single = 0
             Dim highlight As Boolean = False
 
             Dim tmpGroup As WellGroup = Nothing
@@ -251,7 +248,7 @@ Public Class Master
             Dim GroupSourceWells As New List(Of Well)
             Dim GroupDestinationWells As New List(Of Well)
 
-            Dim tmpIntValue As Integer = 0
+            Dim WellPosition As Integer = 0
 
             ' Tags are compared as whole lines, including the closing forms with a backslash such
             ' as "<Well\>". Plate sections must come before groups, because <SW> and <DW> look
@@ -285,10 +282,10 @@ Public Class Master
 
                     If tmpLine = "<Well>" Then
                         'positon, sampleid, volume, value, highlight
-                        tmpIntValue = strrdr.ReadLine.Split("=")(1)
-                        PlateID = strrdr.ReadLine.Split("=")(1)
-                        xdimvol = strrdr.ReadLine.Split("=")(1)
-                        val = strrdr.ReadLine.Split("=")(1)
+                        WellPosition = strrdr.ReadLine.Split("=")(1)
+                        WellSampleID = strrdr.ReadLine.Split("=")(1)
+                        WellVolume = strrdr.ReadLine.Split("=")(1)
+                        WellValue = strrdr.ReadLine.Split("=")(1)
                         ' Files in the old format have no Highlighted line. In that case highlight
                         ' keeps its initial False for every well.
                         If OldFormat = False Then
@@ -296,10 +293,10 @@ Public Class Master
                         End If
                         If SourcePlateLocal = True Then
                             For Each objWell As Well In SourcePlate.Wells
-                                If objWell.Position = tmpIntValue Then
-                                    objWell.SampleID = PlateID
-                                    objWell.Volume = xdimvol
-                                    objWell.MyValue = val
+                                If objWell.Position = WellPosition Then
+                                    objWell.SampleID = WellSampleID
+                                    objWell.Volume = WellVolume
+                                    objWell.MyValue = WellValue
                                     objWell.Highlighted = highlight
                                     Exit For
                                 End If
@@ -308,10 +305,10 @@ Public Class Master
 
                         If DestinationPlateLocal = True Then
                             For Each objWell As Well In DestinationPlate.Wells
-                                If objWell.Position = tmpIntValue Then
-                                    objWell.SampleID = PlateID
-                                    objWell.Volume = xdimvol
-                                    objWell.MyValue = val
+                                If objWell.Position = WellPosition Then
+                                    objWell.SampleID = WellSampleID
+                                    objWell.Volume = WellVolume
+                                    objWell.MyValue = WellValue
                                     objWell.Highlighted = highlight
                                     Exit For
                                 End If
@@ -361,27 +358,27 @@ Public Class Master
                     End If
 
                     If tmpLine = "<SW>" Then
-                        PlateSW = strrdr.ReadLine.Split("=")(1)
+                        GroupWellPosition = strrdr.ReadLine.Split("=")(1)
                         ' Every source well whose Position matches is linked both ways: the group
                         ' lists the well, and the well points back to the group.
                         For Each objWell As Well In SourcePlate.Wells
-                            If objWell.Position = PlateSW Then
+                            If objWell.Position = GroupWellPosition Then
                                 tmpGroup.SourceWells.Add(objWell)
                                 objWell.Group = tmpGroup
                             End If
                         Next
-                        PlateSW = 0
+                        GroupWellPosition = 0
                     End If
 
                     If tmpLine = "<DW>" Then
-                        PlateSW = strrdr.ReadLine.Split("=")(1)
+                        GroupWellPosition = strrdr.ReadLine.Split("=")(1)
                         For Each objWell As Well In DestinationPlate.Wells
-                            If objWell.Position = PlateSW Then
+                            If objWell.Position = GroupWellPosition Then
                                 tmpGroup.DestinationWells.Add(objWell)
                                 objWell.Group = tmpGroup
                             End If
                         Next
-                        PlateSW = 0
+                        GroupWellPosition = 0
                     End If
 
                     If tmpLine = "<Group\>" Then
@@ -817,17 +814,17 @@ Public Class Master
             ' if there is one) and sets its volume to 0.
             Groups.Clear()
 
-            For Each fwwell As Well In SourcePlate.Wells
-                fwwell.Group = Nothing
-                fwwell.Volume = 0
-                fwwell.Invalidate()
+            For Each objWell As Well In SourcePlate.Wells
+                objWell.Group = Nothing
+                objWell.Volume = 0
+                objWell.Invalidate()
             Next
 
             If Not IsNothing(DestinationPlate) Then
-                For Each fwwell As Well In DestinationPlate.Wells
-                    fwwell.Group = Nothing
-                    fwwell.Volume = 0
-                    fwwell.Invalidate()
+                For Each objWell As Well In DestinationPlate.Wells
+                    objWell.Group = Nothing
+                    objWell.Volume = 0
+                    objWell.Invalidate()
                 Next
             End If
         End If
