@@ -9,8 +9,8 @@ Imports System.ComponentModel
 Public Class Well
 
     Private intPosition As Int32 = 0            'internal one-based position number
-    Private intVerticalIndex As Int32 = 0       'zero-based vertical contact with plate
-    Private intHorizontalIndex As Int32 = 0     'zero-based horizontal index with plate
+    Private intVerticalIndex As Int32 = 0       'one-based row index on the plate
+    Private intHorizontalIndex As Int32 = 0     'one-based column index on the plate
     Private intVolume As Int32 = 0              'volume stored in well
     Private sglValue As Single = 0              'dilution factor or other value
     Private strSampleID As String = "Unknown"   'Holds a sample ID (brought from Spotfire analysis)
@@ -209,9 +209,9 @@ Public Class Well
             If Not (IsNothing(MyGroup)) Then
                 ' Selection ring uses the inverted group colour with the alpha kept, e.g. group
                 ' (255, 200, 0) gives a ring of (0, 55, 255).
-                Dim Bask As Color = Color.FromArgb(MyGroup.GroupColor.A, 255 - MyGroup.GroupColor.R, 255 - MyGroup.GroupColor.G, 255 - MyGroup.GroupColor.B)
-                Using BaskPen As New Drawing.Pen(Bask, 4)
-                    e.Graphics.DrawEllipse(BaskPen, 0, 0, Width, Height)
+                Dim RingColor As Color = Color.FromArgb(MyGroup.GroupColor.A, 255 - MyGroup.GroupColor.R, 255 - MyGroup.GroupColor.G, 255 - MyGroup.GroupColor.B)
+                Using RingPen As New Drawing.Pen(RingColor, 4)
+                    e.Graphics.DrawEllipse(RingPen, 0, 0, Width, Height)
                 End Using
             Else
                 e.Graphics.DrawEllipse(SelectionPen, 0, 0, Width, Height)
@@ -221,18 +221,18 @@ Public Class Well
         End If
 
         ' Any plate type other than 96 falls back to the 6 pt fonts.
-        Dim LText As Font = LabelFont384
-        Dim Vol As Font = VolFont384
+        Dim LabelFont As Font = LabelFont384
+        Dim VolFont As Font = VolFont384
         Dim IDFont As Font = IDFont384
         If objMyPlate.PlateType = 96 Then
-            LText = LabelFont96
-            Vol = VolFont96
+            LabelFont = LabelFont96
+            VolFont = VolFont96
             IDFont = IDFont96
         End If
 
         Dim IDstr0 As String
         Dim IDstr1 As String
-        Dim LTextSize As SizeF
+        Dim LabelTextSize As SizeF
         Dim VolTextSize As SizeF
         Dim IDTextSize As SizeF
 
@@ -242,12 +242,12 @@ Public Class Well
         Select Case Master.SourceToolStripComboBox.Text
             Case "Index/Volume"
 
-                LTextSize = e.Graphics.MeasureString(CStr(intPosition), LText)
+                LabelTextSize = e.Graphics.MeasureString(CStr(intPosition), LabelFont)
                 ' Position is centred at one third of the height, and volume near 65 % of it.
-                e.Graphics.DrawString(CStr(intPosition), LText, Brushes.Black, Me.Width / 2 - LTextSize.Width / 2, Me.Height / 3 - LTextSize.Height / 3)
+                e.Graphics.DrawString(CStr(intPosition), LabelFont, Brushes.Black, Me.Width / 2 - LabelTextSize.Width / 2, Me.Height / 3 - LabelTextSize.Height / 3)
 
-                VolTextSize = e.Graphics.MeasureString(CStr(intVolume), Vol)
-                e.Graphics.DrawString(CStr(intVolume), Vol, Brushes.Black, Me.Width / 2 - VolTextSize.Width / 2, Me.Height * 0.65 - VolTextSize.Height / 3)
+                VolTextSize = e.Graphics.MeasureString(CStr(intVolume), VolFont)
+                e.Graphics.DrawString(CStr(intVolume), VolFont, Brushes.Black, Me.Width / 2 - VolTextSize.Width / 2, Me.Height * 0.65 - VolTextSize.Height / 3)
 
             Case "Sample name"
                 ' SampleID must not be Nothing in this mode. IDs longer than 5 characters are
@@ -255,13 +255,13 @@ Public Class Well
                 ' centred on the first part's width.
                 If (strSampleID.Length > 5) Then
                     IDstr0 = strSampleID.Substring(0, 5)
-                    IDTextSize = e.Graphics.MeasureString(IDstr0, LText)
+                    IDTextSize = e.Graphics.MeasureString(IDstr0, LabelFont)
                     e.Graphics.DrawString(IDstr0, IDFont, Brushes.Black, Me.Width / 2 - IDTextSize.Width / 2, Me.Height / 3 - IDTextSize.Height / 3)
 
                     IDstr1 = strSampleID.Substring(5)
                     e.Graphics.DrawString(IDstr1, IDFont, Brushes.Black, Me.Width / 2 - IDTextSize.Width / 2, Me.Height * 0.65 - IDTextSize.Height / 3)
                 Else
-                    IDTextSize = e.Graphics.MeasureString(strSampleID, LText)
+                    IDTextSize = e.Graphics.MeasureString(strSampleID, LabelFont)
                     e.Graphics.DrawString(strSampleID, IDFont, Brushes.Black, Me.Width / 2 - IDTextSize.Width / 2, Me.Height / 3 - IDTextSize.Height / 3)
                 End If
 
@@ -285,11 +285,11 @@ Public Class Well
         ' of 1.
         If (e.Button = MouseButtons.Left) Then
 
-            Dim Rad As Integer = 1
-            If (objMyPlate.PlateType = 96) Then Rad = 50
-            If (objMyPlate.PlateType = 384) Then Rad = 25
-            objMyPlate.MouseDown_X = (intHorizontalIndex - 1) * Rad + e.X
-            objMyPlate.MouseDown_Y = (intVerticalIndex - 1) * Rad + e.Y
+            Dim Pitch As Integer = 1
+            If (objMyPlate.PlateType = 96) Then Pitch = 50
+            If (objMyPlate.PlateType = 384) Then Pitch = 25
+            objMyPlate.MouseDown_X = (intHorizontalIndex - 1) * Pitch + e.X
+            objMyPlate.MouseDown_Y = (intVerticalIndex - 1) * Pitch + e.Y
         End If
     End Sub
 
@@ -543,8 +543,8 @@ Public Class Well
 
         ' An unknown name adds nothing, but the refresh calls below still run.
         If Not (IsNothing(CurrentGroup)) Then
-            If Not (IsNothing(MyGroup)) Then MyGroup.DestinationWells.Remove(CType(Me, Well))
-            CurrentGroup.DestinationWells.Add(CType(Me, Well))
+            If Not (IsNothing(MyGroup)) Then MyGroup.DestinationWells.Remove(Me)
+            CurrentGroup.DestinationWells.Add(Me)
             MyGroup = CurrentGroup
             Me.Invalidate()
         End If
@@ -558,21 +558,21 @@ Public Class Well
     Private Sub TransferHereToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TransferHereToolStripMenuItem.Click
         ' Collects the distinct group names of the selected source wells. Selected ungrouped wells
         ' are ignored.
-        Dim WellNames As New List(Of String)
+        Dim GroupNames As New List(Of String)
         Dim Matched As Boolean = False
 
         For Each v As Well In Master.SourcePlate.Wells
             If (v.Selected) Then
                 If Not (IsNothing(v.Group)) Then
                     Matched = False
-                    For Each w As String In WellNames
-                        If (w = v.Group.GroupName) Then
+                    For Each KnownName As String In GroupNames
+                        If (KnownName = v.Group.GroupName) Then
                             Matched = True
                             Exit For
                         End If
                     Next
                     If (Matched = False) Then
-                        WellNames.Add(v.Group.GroupName)
+                        GroupNames.Add(v.Group.GroupName)
                     End If
                 End If
             End If
@@ -581,10 +581,10 @@ Public Class Well
         Dim GroupNotSelected As Boolean = False
 
         ' True when at least one source well of that single group is not selected.
-        If (WellNames.Count() = 1) Then
+        If (GroupNames.Count() = 1) Then
             For Each v As Well In Master.SourcePlate.Wells
                 If Not (IsNothing(v.Group)) Then
-                    If (v.Group.GroupName = WellNames(0)) Then
+                    If (v.Group.GroupName = GroupNames(0)) Then
                         If (v.Selected = False) Then
                             GroupNotSelected = True
                             Exit For
@@ -597,23 +597,23 @@ Public Class Well
         ' One fully selected group transfers directly. One partly selected group asks the user
         ' first. No group or several groups open the new-group dialog, e.g. a selection spanning
         ' groups "A" and "B" gives a count of 2.
-        If (WellNames.Count() = 1) Then
+        If (GroupNames.Count() = 1) Then
             If (GroupNotSelected = True) Then
                 Dim msgresult As MsgBoxResult
                 msgresult = MsgBox("Not all wells from the current group are selected! Add them to the current group? Yes - Add; No - Create new group.", MsgBoxStyle.YesNoCancel)
                 Select Case msgresult
                     Case MsgBoxResult.Yes
-                        TransferHere(WellNames(0))
+                        TransferHere(GroupNames(0))
                     Case MsgBoxResult.No
                         ' "No" prefills the existing group name in the dialog.
-                        NewGroup.NameTextBox.Text = WellNames(0)
+                        NewGroup.NameTextBox.Text = GroupNames(0)
                         NewGroup.Mode = 1
                         NewGroup.ShowDialog()
                     Case MsgBoxResult.Cancel
                         Exit Sub
                 End Select
             Else
-                TransferHere(WellNames(0))
+                TransferHere(GroupNames(0))
             End If
         Else
             ' The name box is not cleared here, unlike in the "Add to existing group" path, so it
