@@ -106,9 +106,9 @@ Public Class Plate
     Private Sub Initialize96Plate()
         'Populate Wells list
         Dim listWells96 As New List(Of Well)
-        ' Wells are filled column by column: intWell is the row (1 = A to 8 = H) and intCount is
+        ' Wells are filled column by column: intRow is the row (1 = A to 8 = H) and intCount is
         ' the 1-based index in that order. For example, well 9 is A2 and well 96 is H12.
-        Dim intWell As Integer = 1
+        Dim intRow As Integer = 1
         Dim intColumn As Integer = 1
         Dim strWellName As String = ""
 
@@ -125,7 +125,7 @@ Public Class Plate
         Dim intWellYIncrement As Integer = intWellWidth
 
         For intCount As Integer = 1 To 96
-            Select Case intWell
+            Select Case intRow
                 Case 1
                     strWellName = "A" & intColumn
                 Case 2
@@ -144,7 +144,7 @@ Public Class Plate
                     strWellName = "H" & intColumn
             End Select
 
-            Dim newWell As New Well(Me, intCount, strWellName, intWell, intColumn, "")
+            Dim newWell As New Well(Me, intCount, strWellName, intRow, intColumn, "")
             With newWell
                 .Size = New Size(intWellWidth, intWellHeight)
                 .Location = New Point(intPointX, intPointY)
@@ -154,15 +154,15 @@ Public Class Plate
             'Set next Well point
             intPointY = intPointY + intWellYIncrement
 
-            intWell += 1
+            intRow += 1
             ' After row H, go back to the top row and move one column right.
-            If intWell = 9 Then
+            If intRow = 9 Then
                 intPointY = intPointY_original
 
                 intPointX = intPointX + IntWellXIncrement
 
                 intColumn += 1
-                intWell = 1
+                intRow = 1
             End If
         Next intCount
 
@@ -174,7 +174,7 @@ Public Class Plate
         'Populate Wells list
         Dim listWells384 As New List(Of Well)
         ' Same column-major order with 16 rows (A to P). Well 17 is A2 and well 384 is P24.
-        Dim intWell As Integer = 1
+        Dim intRow As Integer = 1
         Dim intColumn As Integer = 1
         Dim strWellName As String = ""
 
@@ -191,7 +191,7 @@ Public Class Plate
         Dim intWellYIncrement As Integer = intWellWidth
 
         For intCount As Integer = 1 To 384
-            Select Case intWell
+            Select Case intRow
                 Case 1
                     strWellName = "A" & intColumn
                 Case 2
@@ -229,7 +229,7 @@ Public Class Plate
                     strWellName = "P" & intColumn
             End Select
 
-            Dim newWell As New Well(Me, intCount, strWellName, intWell, intColumn, "")
+            Dim newWell As New Well(Me, intCount, strWellName, intRow, intColumn, "")
             With newWell
                 .Size = New Size(intWellWidth, intWellHeight)
                 .Location = New Point(intPointX, intPointY)
@@ -239,14 +239,14 @@ Public Class Plate
             'Set next Well point
             intPointY = intPointY + intWellYIncrement
 
-            intWell += 1
-            If intWell = 17 Then
+            intRow += 1
+            If intRow = 17 Then
                 intPointY = intPointY_original
 
                 intPointX = intPointX + IntWellXIncrement
 
                 intColumn += 1
-                intWell = 1
+                intRow = 1
             End If
         Next intCount
 
